@@ -1,0 +1,61 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' What the tests share: the program folder the build puts batchHandBrake.exe in, its ini, the
+''' main form opened as the program opens it, and modal windows answered from a Timer.
+''' </summary>
+Friend Module Driver
+    Friend ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(Global.batchHandBrake.batchHandBrake).Assembly.Location)
+    Friend ReadOnly IniFile As String = Path.Combine(ProgramFolder, "batchHandBrake.ini")
+
+    ''' <summary>Writes the ini (none at all when no lines are given) and shows a new main form.</summary>
+    Friend Function OpenMain(ParamArray iniLines As String()) As Global.batchHandBrake.batchHandBrake
+        File.Delete(IniFile)
+        If iniLines.Length > 0 Then File.WriteAllLines(IniFile, iniLines)
+        Dim main As New Global.batchHandBrake.batchHandBrake
+        main.Show()
+        Return main
+    End Function
+
+    ''' <summary>
+    ''' Runs act. Each modal window it opens is recorded as its caption and texts, one a line, and
+    ''' answered: an InputBox takes the next answer and OK, any other window is closed.
+    ''' </summary>
+    Friend Function Answering(act As Action, ParamArray answers As String()) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New List(Of Form)
+        Dim ticker As New Timer With {.Interval = 100}
+        AddHandler ticker.Tick,
+            Sub()
+                Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso Not handled.Contains(f))
+                If dialog Is Nothing Then Exit Sub
+                handled.Add(dialog)
+                Dim texts As New List(Of String) From {dialog.Text}
+                Dim message = dialog.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If message IsNot Nothing Then texts.Add(message.GetValue(dialog))
+                AddTexts(dialog, texts)
+                seen.Add(String.Join(vbLf, texts))
+                Dim input = dialog.Controls.OfType(Of TextBox).FirstOrDefault
+                If message Is Nothing AndAlso input IsNot Nothing AndAlso seen.Count <= answers.Length Then
+                    input.Text = answers(seen.Count - 1)
+                    dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                Else
+                    dialog.Close()
+                End If
+            End Sub
+        ticker.Start()
+        Try
+            act()
+        Finally
+            ticker.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Sub AddTexts(parent As Control, texts As List(Of String))
+        For Each c As Control In parent.Controls
+            If c.Visible AndAlso (TypeOf c Is TextBoxBase OrElse TypeOf c Is Label) Then texts.Add(c.Text)
+            AddTexts(c, texts)
+        Next
+    End Sub
+End Module
