@@ -88,7 +88,7 @@ Public Class batchHandBrake
                 On Error GoTo EH0
                 FolderBrowserDialog1.SelectedPath = Trim(Mid(pl, eq_pos + 1))
                 On Error GoTo 0
-                procFolder.Text = FolderBrowserDialog1.SelectedPath
+                targetDir.Text = FolderBrowserDialog1.SelectedPath
                 parmSource = parmSource & "TARGET_DIR=" & FolderBrowserDialog1.SelectedPath & vbCrLf
             Case "CLI_LOC"
                 handbrakeLoc.Text = Trim(Mid(pl, eq_pos + 1))

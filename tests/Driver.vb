@@ -8,12 +8,15 @@ Friend Module Driver
     Friend ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(Global.batchHandBrake.batchHandBrake).Assembly.Location)
     Friend ReadOnly IniFile As String = Path.Combine(ProgramFolder, "batchHandBrake.ini")
 
+    ''' <summary>What the last OpenMain showed in message boxes while the form loaded.</summary>
+    Friend LoadMessages As List(Of String)
+
     ''' <summary>Writes the ini (none at all when no lines are given) and shows a new main form.</summary>
     Friend Function OpenMain(ParamArray iniLines As String()) As Global.batchHandBrake.batchHandBrake
         File.Delete(IniFile)
         If iniLines.Length > 0 Then File.WriteAllLines(IniFile, iniLines)
         Dim main As New Global.batchHandBrake.batchHandBrake
-        main.Show()
+        LoadMessages = Answering(Sub() main.Show())
         Return main
     End Function
 
