@@ -84,10 +84,10 @@ Public Class helpScreen
             Case "BATCHHANDBRAKE.RTF"
                 Me.Text = "batchHandBrake Help"
 
-            Case "BATCHHANDBRAKE.TXT"
+            Case "BATCHHANDBRAKEVERSHIST.TXT"
                 Me.Text = "batchHandBrake Version History"
 
-            Case "BATCHHANDBRAKE.RTF"
+            Case "BATCHHANDBRAKEVERSHIST.RTF"
                 Me.Text = "batchHandBrake Version History"
 
 
