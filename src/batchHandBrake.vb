@@ -75,10 +75,11 @@ Public Class batchHandBrake
         curr_parm_name = UCase(Trim(Microsoft.VisualBasic.Left(pl, eq_pos - 1)))
         Select Case curr_parm_name
             Case "SOURCE_DIR"
-                ' If the folder cannot be set, EH0 puts in the program folder and Resume Next
-                ' carries on with the statement after the failed assignment.
+                ' A missing folder raises error 76 (path not found): EH0 puts in the program folder
+                ' and Resume Next carries on with the statement after the raise.
                 On Error GoTo EH0
                 FolderBrowserDialog1.SelectedPath = Trim(Mid(pl, eq_pos + 1))
+                If Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then Error 76
                 On Error GoTo 0
                 procFolder.Text = FolderBrowserDialog1.SelectedPath
                 refreshFileNames()
@@ -87,6 +88,7 @@ Public Class batchHandBrake
                 targetDir.Text = Trim(Mid(pl, eq_pos + 1))
                 On Error GoTo EH0
                 FolderBrowserDialog1.SelectedPath = Trim(Mid(pl, eq_pos + 1))
+                If Not Directory.Exists(FolderBrowserDialog1.SelectedPath) Then Error 76
                 On Error GoTo 0
                 targetDir.Text = FolderBrowserDialog1.SelectedPath
                 parmSource = parmSource & "TARGET_DIR=" & FolderBrowserDialog1.SelectedPath & vbCrLf

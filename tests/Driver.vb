@@ -7,6 +7,7 @@
 Friend Module Driver
     Friend ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(Global.batchHandBrake.batchHandBrake).Assembly.Location)
     Friend ReadOnly IniFile As String = Path.Combine(ProgramFolder, "batchHandBrake.ini")
+    Friend ReadOnly StubsFolder As String = Path.GetFullPath(Path.Combine(ProgramFolder, "..", "..", "..", "..", "stubs"))
 
     ''' <summary>What the last OpenMain showed in message boxes while the form loaded.</summary>
     Friend LoadMessages As List(Of String)
@@ -21,8 +22,10 @@ Friend Module Driver
     End Function
 
     ''' <summary>
-    ''' Runs act. Each modal window it opens is recorded as its caption and texts, one a line, and
-    ''' answered: an InputBox takes the next answer and OK, any other window is closed.
+    ''' Runs act. Each modal window it opens is recorded as its caption and texts, one a line. The
+    ''' n-th window takes the n-th answer: an InputBox gets it typed in, a folder dialog gets that
+    ''' folder chosen, and either is then OKed; a message box, or a window past the answers, is
+    ''' closed.
     ''' </summary>
     Friend Function Answering(act As Action, ParamArray answers As String()) As List(Of String)
         Dim seen As New List(Of String)
@@ -39,8 +42,13 @@ Friend Module Driver
                 AddTexts(dialog, texts)
                 seen.Add(String.Join(vbLf, texts))
                 Dim input = dialog.Controls.OfType(Of TextBox).FirstOrDefault
-                If message Is Nothing AndAlso input IsNot Nothing AndAlso seen.Count <= answers.Length Then
-                    input.Text = answers(seen.Count - 1)
+                Dim tree = dialog.Controls.OfType(Of TreeView).FirstOrDefault
+                If message Is Nothing AndAlso seen.Count <= answers.Length AndAlso (input IsNot Nothing OrElse tree IsNot Nothing) Then
+                    If tree Is Nothing Then
+                        input.Text = answers(seen.Count - 1)
+                    Else
+                        tree.SelectedNode = FolderNode(tree.Nodes(0).Nodes(0), answers(seen.Count - 1))
+                    End If
                     dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                 Else
                     dialog.Close()
@@ -53,6 +61,22 @@ Friend Module Driver
             ticker.Dispose()
         End Try
         Return seen
+    End Function
+
+    ''' <summary>Expands the folder tree from node, "/", down to folder.</summary>
+    Private Function FolderNode(node As TreeNode, folder As String) As TreeNode
+        If node.Tag.ToString = folder Then Return node
+        node.Expand()
+        Return FolderNode(node.Nodes.Cast(Of TreeNode).First(Function(n) (folder & "/").StartsWith(n.Tag.ToString & "/")), folder)
+    End Function
+
+    ''' <summary>A new folder under the temporary folder, holding the named files.</summary>
+    Friend Function NewFolder(ParamArray files As String()) As String
+        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bhb " & Guid.NewGuid.ToString("N"))).FullName
+        For Each name In files
+            File.WriteAllText(Path.Combine(folder, name), name)
+        Next
+        Return folder
     End Function
 
     Private Sub AddTexts(parent As Control, texts As List(Of String))

@@ -1,15 +1,13 @@
 Public Class ProcessingTests
-    Private ReadOnly source As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bhb source " & Guid.NewGuid.ToString("N"))).FullName
-    Private ReadOnly target As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bhb target " & Guid.NewGuid.ToString("N"))).FullName
+    Private ReadOnly source As String = NewFolder("notes.txt")
+    Private ReadOnly target As String = NewFolder()
 
     ''' <summary>Two one-second clips and a file that the mask "*.avi" leaves out.</summary>
     Private Function OpenOnClips(ParamArray flags As String()) As Global.batchHandBrake.batchHandBrake
         For Each clip In {"a.avi", "b.avi"}
             Process.Start("ffmpeg", "-loglevel error -y -f lavfi -i testsrc=duration=1:size=64x48:rate=10 """ & Path.Combine(source, clip) & """").WaitForExit()
         Next
-        File.WriteAllText(Path.Combine(source, "notes.txt"), "not a clip")
-        Dim main = OpenMain({"SOURCE_DIR=" & source, "TARGET_DIR=" & target,
-                             "CLI_LOC=" & Path.GetFullPath(Path.Combine(ProgramFolder, "..", "..", "..", "..", "stubs")),
+        Dim main = OpenMain({"SOURCE_DIR=" & source, "TARGET_DIR=" & target, "CLI_LOC=" & StubsFolder,
                              "NUM_PROCESSES=2", "OPTIONNAME=small", "OPTIONSTRING=-e x264 -q 30", "SELECTED_OPTION=0"}.Concat(flags).ToArray)
         Assert.Empty(LoadMessages)
         main.searchPattern.Text = "*.avi"
