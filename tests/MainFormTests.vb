@@ -13,6 +13,12 @@ Public Class MainFormTests
         Return main.fileNames.SelectedItems.Cast(Of String).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray
     End Function
 
+    ''' <summary>The folders, escape character, suffix and process count that the form shows.</summary>
+    Private Shared Function Values(main As Global.batchHandBrake.batchHandBrake) As String()
+        Return {main.procFolder.Text, main.targetDir.Text, main.handbrakeLoc.Text,
+                main.mnuEscapeCharacterValue.Text, main.mnuGenSuff.Text, main.mnuprocessesToUse.Text}
+    End Function
+
     <Fact>
     Public Sub StartFromAnEmptyFolderOpensTheMainFormAndCreatesTheIni()
         Dim main = OpenMain()
@@ -25,8 +31,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub SettingsLoadFromTheIniAndAnUnknownKeyIsReported()
         Dim main = OpenMain(Settings.Concat({"COLOUR=red"}).ToArray)
-        Assert.Equal({source, target, StubsFolder, "#", "mkv", "3"}, {main.procFolder.Text, main.targetDir.Text, main.handbrakeLoc.Text,
-                     main.mnuEscapeCharacterValue.Text, main.mnuGenSuff.Text, main.mnuprocessesToUse.Text})
+        Assert.Equal({source, target, StubsFolder, "#", "mkv", "3"}, Values(main))
         Assert.True(main.caseSensitive.Checked AndAlso main.reverseSelection.Checked AndAlso main.DisplayCommandOnly.Checked)
         Assert.Equal(7, main.fileNames.Items.Count)
         Assert.Equal({"fast", "slow"}, main.optionBox.Items.Cast(Of String))
@@ -55,8 +60,7 @@ Public Class MainFormTests
         main.Close()
         Dim again As New Global.batchHandBrake.batchHandBrake
         Assert.Empty(Answering(Sub() again.Show()))
-        Assert.Equal({source, target, StubsFolder, "#", "m4v", "3"}, {again.procFolder.Text, again.targetDir.Text, again.handbrakeLoc.Text,
-                     again.mnuEscapeCharacterValue.Text, again.mnuGenSuff.Text, again.mnuprocessesToUse.Text})
+        Assert.Equal({source, target, StubsFolder, "#", "m4v", "3"}, Values(again))
         Assert.True(again.caseSensitive.Checked AndAlso Not again.reverseSelection.Checked AndAlso again.DisplayCommandOnly.Checked)
         Assert.Equal({"fast", "slow"}, again.optionBox.Items.Cast(Of String))
         Assert.Equal("-q 30 ", again.optionText.Text)
