@@ -678,7 +678,7 @@ EndIt:
                     optionPart &= Mid(optionText.Text, cnt, 1)
                     cnt += 1
                 End While
-                If cnt <= Len(optionText.Text) - 1 Then
+                If cnt <= Len(optionText.Text) Then
                     optionPart &= Mid(optionText.Text, cnt, 1)
                 End If
                 partCNT += 1
@@ -691,7 +691,7 @@ EndIt:
                     optionPart &= Mid(optionText.Text, cnt, 1)
                     cnt += 1
                 End While
-                If cnt <= Len(optionText.Text) - 1 Then
+                If cnt <= Len(optionText.Text) Then
                     optionPart &= Mid(optionText.Text, cnt, 1)
                 End If
                 partCNT += 1

@@ -122,6 +122,10 @@ Public Class MainFormTests
         Assert.Equal("-q 30 ", main.optionText.Text)
         main.optionText.Text = "HandBrakeCLI.exe -i ""a b.mkv"" -o out.mp4 -e x264 -q 20"
         Assert.Equal("-e x264 -q 20 ", main.optionText.Text)
+        main.optionText.Text = "HandBrakeCLI.exe -i ""a b.avi"" -o x.mp4 -q 30 -e ""x264"""
+        Assert.Equal("-q 30 -e ""x264"" ", main.optionText.Text)
+        main.optionText.Text = "-e x264 --title 'two words'"
+        Assert.Equal("-e x264 --title 'two words' ", main.optionText.Text)
         main.Close()
     End Sub
 
