@@ -659,6 +659,8 @@ EndIt:
         Dim partCNT As Integer
         Dim parts(100) As String
         Dim newOptionText As String
+        Dim caret As Integer
+        caret = optionText.SelectionStart
         cnt = 1
         optionPart = ""
         partCNT = -1
@@ -727,6 +729,8 @@ EndIt:
         Next
 
         optionText.Text = newOptionText
+        ' Setting the text puts the caret at the start, so it goes back where the typing left it.
+        optionText.SelectionStart = Math.Min(caret, Len(newOptionText))
         changingOptionText = False
     End Sub
 

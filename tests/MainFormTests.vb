@@ -126,6 +126,11 @@ Public Class MainFormTests
         Assert.Equal("-q 30 -e ""x264"" ", main.optionText.Text)
         main.optionText.Text = "-e x264 --title 'two words'"
         Assert.Equal("-e x264 --title 'two words' ", main.optionText.Text)
+        main.optionText.Text = ""
+        For Each key In "-e x264 -q 20"
+            main.optionText.SelectedText = key
+        Next
+        Assert.Equal("-e x264 -q 20 ", main.optionText.Text)
         main.Close()
     End Sub
 
