@@ -111,7 +111,7 @@ Public Class batchHandBrake
                 parmSource = parmSource & "NUM_PROCESSES=" & mnuprocessesToUse.Text & vbCrLf
             Case "GENSUFF"
                 mnuGenSuff.Text = Trim(Mid(pl, eq_pos + 1))
-                parmSource = parmSource & "GENSUFF=" & mnuEscapeCharacterValue.Text & vbCrLf
+                parmSource = parmSource & "GENSUFF=" & mnuGenSuff.Text & vbCrLf
             ' OPTIONSTRING fills the slot of the most recent OPTIONNAME, so in the file each name
             ' must come before its string.
             Case "OPTIONNAME"
@@ -190,17 +190,20 @@ EH0:
         mnuEscapeCharacterValue.Text = "\"
 
         ' Lines containing "=" are KEY=value settings. All other lines are bare flags.
-        Do While inFile.Peek <> -1
-            respLine = inFile.ReadLine
-            respLineTMP = Trim(respLine)
-            newEqPos = InStr(respLineTMP, "=")
-            If newEqPos <> 0 Then
-                SetParm_Value(respLine, newEqPos)
-            Else
-                SetParm_Option(respLine)
-            End If
-        Loop
-        inFile.Close()
+        Try
+            Do While inFile.Peek <> -1
+                respLine = inFile.ReadLine
+                respLineTMP = Trim(respLine)
+                newEqPos = InStr(respLineTMP, "=")
+                If newEqPos <> 0 Then
+                    SetParm_Value(respLine, newEqPos)
+                Else
+                    SetParm_Option(respLine)
+                End If
+            Loop
+        Finally
+            inFile.Close()
+        End Try
     End Sub
 
     Private Sub saveParameters()
@@ -525,11 +528,14 @@ EndIt:
             Exit Sub
         End If
         processesToUse = Val(mnuprocessesToUse.Text)
+        ' The waits below let the window respond, so Start is off until this run ends, and the
+        ' run works on the files selected now.
+        startProcessing.Enabled = False
 
         For tmp = 0 To processesToUse - 1
             prcStarted(tmp) = False
         Next
-        For Each inLoc In fileNames.SelectedIndices
+        For Each inLoc In fileNames.SelectedIndices.Cast(Of Integer).ToArray
             ' Only the last extension is removed. For example, "clip.part1.mkv" gives "clip.part1"
             ' plus the generated suffix.
             If InStr(fileNames.Items(inLoc), ".") > 0 Then
@@ -578,6 +584,7 @@ EndIt:
                 psi(tmp) = New ProcessStartInfo
                 psi(tmp).Arguments = " -i """ & procFolder.Text & "\" & fileNames.Items(inLoc) & """" & " -o """ & targetDir.Text & "\" & fileNameNoExt & "." & mnuGenSuff.Text & """ " & optionText.Text
                 psi(tmp).FileName = handbrakeLoc.Text & "\HandBrakeCLI.exe"
+                If prc(tmp) IsNot Nothing Then prc(tmp).Dispose()
                 prc(tmp) = New Process
                 prc(tmp).StartInfo = psi(tmp)
                 prc(tmp).Start()
@@ -623,6 +630,7 @@ EndIt:
 
         ToolStripStatusLabel1.Text = "All Processing now compete"
         statusStrip1.Refresh()
+        startProcessing.Enabled = True
 
     End Sub
 
