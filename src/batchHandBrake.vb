@@ -64,7 +64,7 @@ Public Class batchHandBrake
         ToolStripStatusLabel1.Text = ""
         setFormCaption("")
         ' Applies the current mask to the file list just loaded.
-        TextBox1_TextChanged(sender, e)
+        searchPattern_TextChanged(sender, e)
     End Sub
 
     Private Sub SetParm_Value(pl As String, eq_pos As Integer)
@@ -247,7 +247,7 @@ EH0:
         outFile.Close()
     End Sub
 
-    Private Sub fndDir_Click_1(sender As Object, e As EventArgs) Handles fndDir.Click
+    Private Sub fndDir_Click(sender As Object, e As EventArgs) Handles fndDir.Click
         Dim result As DialogResult
         Dim objFolderBrowseDialog As New FolderBrowserDialog
         objFolderBrowseDialog.Description = "Select the Folder to be processed"
@@ -257,7 +257,7 @@ EH0:
             procFolder.Text = objFolderBrowseDialog.SelectedPath
         End If
         refreshFileNames()
-        TextBox1_TextChanged(sender, e)
+        searchPattern_TextChanged(sender, e)
 
     End Sub
     Private Sub refreshFileNames()
@@ -298,7 +298,7 @@ EH0:
     ''' Every file's selection is reset from the mask. Reverse Selection inverts it, and
     ''' case-insensitive mode uppercases both pattern and name.
     ''' </summary>
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles searchPattern.TextChanged
+    Private Sub searchPattern_TextChanged(sender As Object, e As EventArgs) Handles searchPattern.TextChanged
         Dim fchanging As Boolean
         Dim testSelect As Boolean
         Dim selectedFileName As String
@@ -507,7 +507,7 @@ EndIt:
     End Sub
 
     Private Sub caseSensitive_CheckedChanged(sender As Object, e As EventArgs) Handles caseSensitive.CheckedChanged
-        TextBox1_TextChanged(sender, e)
+        searchPattern_TextChanged(sender, e)
     End Sub
 
     Private Sub optionBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles optionBox.SelectedIndexChanged
@@ -761,12 +761,12 @@ EndIt:
         End If
     End Sub
 
-    Private Sub AboutToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles AboutToolStripItem.Click
+    Private Sub AboutToolStripItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripItem.Click
         frmAbout.ShowDialog()
 
     End Sub
 
-    Private Sub HelpToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles HelpToolStripItem.Click
+    Private Sub HelpToolStripItem_Click(sender As Object, e As EventArgs) Handles HelpToolStripItem.Click
         helpScreen.Activate()
         helpScreen.inputFile = "batchHandBrake.rtf"
         helpScreen.ShowDialog()

@@ -1,6 +1,6 @@
 Public NotInheritable Class frmAbout
 
-    Private Sub AboutBox1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' An empty Title falls back to the assembly name, so the caption is never just "About ".
         If My.Application.Info.Title <> "" Then
