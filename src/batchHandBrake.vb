@@ -12,7 +12,7 @@ Public Class batchHandBrake
     Private fileNamesWidth As Integer
     Private fileNamesHeight As Integer
     Private changingOptionText As Boolean
-    Private processesToUseTMP As Integer
+    Private defaultProcessesToUse As Integer
     Private psi(100) As ProcessStartInfo
     Private prc(100) As Process
     Private prcStarted(100) As Boolean
@@ -41,8 +41,8 @@ Public Class batchHandBrake
         ToolStripStatusLabel1.Text = "Starting ......"
         ' Default number of parallel conversions is the core count minus 2, never below 1. For
         ' example, 8 cores gives 6.
-        processesToUseTMP = System.Environment.ProcessorCount - 2
-        If processesToUseTMP < 1 Then processesToUseTMP = 1
+        defaultProcessesToUse = System.Environment.ProcessorCount - 2
+        If defaultProcessesToUse < 1 Then defaultProcessesToUse = 1
 
         ' The designed sizes are recorded before anything changes. Form_Resize uses them as the
         ' minimum size and as fixed margins.
@@ -55,7 +55,7 @@ Public Class batchHandBrake
 
         GetParameters()
         ' "<not set>" is still there only when the INI had no NUM_PROCESSES line.
-        If mnuprocessesToUse.Text = "<not set>" Then mnuprocessesToUse.Text = processesToUseTMP
+        If mnuprocessesToUse.Text = "<not set>" Then mnuprocessesToUse.Text = defaultProcessesToUse
         If optionBox.Items.Count > 0 Then
             If optionBox.SelectedIndex = -1 Then
                 optionBox.SelectedIndex = 0
@@ -754,7 +754,7 @@ EndIt:
                 mnuprocessesToUse.Text = "64"
             End If
         ElseIf Val(inTmp) = 0 Then
-            mnuprocessesToUse.Text = processesToUseTMP
+            mnuprocessesToUse.Text = defaultProcessesToUse
         Else
             mnuprocessesToUse.Text = "1"
 
