@@ -299,11 +299,7 @@ EH0:
     ''' case-insensitive mode uppercases both pattern and name.
     ''' </summary>
     Private Sub searchPattern_TextChanged(sender As Object, e As EventArgs) Handles searchPattern.TextChanged
-        Dim fchanging As Boolean
-        Dim testSelect As Boolean
         Dim selectedFileName As String
-        fchanging = True
-        testSelect = True
         Dim thisPattern As String
 
         Dim selCnt As Integer
@@ -330,8 +326,6 @@ EH0:
                 End If
             End If
         Next
-        fchanging = False
-        testSelect = False
         selCnt = fileNames.SelectedIndices.Count
         setFormCaption("Files Selected :" & Str(selCnt) & " of " & Str(fileNames.Items.Count))
         ToolStripStatusLabel1.Text = "Files Selected :" & Str(selCnt) & " of " & Str(fileNames.Items.Count)
@@ -635,9 +629,7 @@ EndIt:
     End Sub
 
     Private Sub mnuGenSuff_Click(sender As Object, e As EventArgs) Handles mnuGenSuff.Click
-        Dim tmpSuff As String
-        tmpSuff = InputBox("Enter the suffix to be generated", "New File Suffix", mnuGenSuff.Text)
-        mnuGenSuff.Text = tmpSuff
+        mnuGenSuff.Text = InputBox("Enter the suffix to be generated", "New File Suffix", mnuGenSuff.Text)
     End Sub
 
     Private Sub fileNames_SelectedIndexChanged(sender As Object, e As EventArgs) Handles fileNames.SelectedIndexChanged

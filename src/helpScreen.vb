@@ -120,7 +120,6 @@ Public Class helpScreen
             textHelp.Height = Height - (formHeight - textHeight)
 
         End If
-        Exit Sub
     End Sub
 
     Private Sub textHelp_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles textHelp.TextChanged
